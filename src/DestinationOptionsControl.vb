@@ -38,21 +38,21 @@ Partial Public Class DestinationOptionsControl
             ' not assigned here.
             Select Case True
                 Case uiCreateRadioButton.Checked
-                    .CreatePath = DestinationOptions.PathCreationOptions.Create
+                    .CreatePath = DestinationFolderOptions.Create
                 Case uiCreateAndWarnRadioButton.Checked
-                    .CreatePath = DestinationOptions.PathCreationOptions.CreateAndWarn
+                    .CreatePath = DestinationFolderOptions.CreateAndWarn
                 Case uiTerminateRadioButton.Checked
-                    .CreatePath = DestinationOptions.PathCreationOptions.Terminate
+                    .CreatePath = DestinationFolderOptions.Terminate
             End Select
             ' This mapping must stay the reverse of the one in UpdatePropertyPane, or a saved
             ' choice reloads onto a different button.
             Select Case True
                 Case uiOption1RadioButton.Checked
-                    .AdjustPath = DestinationOptions.PathAdjustments.Subfolder
+                    .AdjustPath = StartingFolderOptions.MakeAsSubFolder
                 Case uiOption2RadioButton.Checked
-                    .AdjustPath = DestinationOptions.PathAdjustments.ReplicateEntirePath
+                    .AdjustPath = StartingFolderOptions.MakeAsRoot
                 Case uiOption3RadioButton.Checked
-                    .AdjustPath = DestinationOptions.PathAdjustments.MakeIdenticalFolder
+                    .AdjustPath = StartingFolderOptions.UseFullPath
             End Select
         End With
         Me.Value = ObjectSerializer.Serialize(dest)
@@ -70,21 +70,21 @@ Partial Public Class DestinationOptionsControl
             uiClearCheckBox.Checked = options.ClearPath
 
             Select Case options.CreatePath
-                Case DestinationOptions.PathCreationOptions.Create
+                Case DestinationFolderOptions.Create
                     uiCreateRadioButton.Checked = True
-                Case DestinationOptions.PathCreationOptions.CreateAndWarn
+                Case DestinationFolderOptions.CreateAndWarn
                     uiCreateAndWarnRadioButton.Checked = True
-                Case DestinationOptions.PathCreationOptions.Terminate
+                Case DestinationFolderOptions.Terminate
                     uiTerminateRadioButton.Checked = True
             End Select
 
 
             Select Case options.AdjustPath
-                Case DestinationOptions.PathAdjustments.Subfolder
+                Case StartingFolderOptions.MakeAsSubFolder
                     uiOption1RadioButton.Checked = True
-                Case DestinationOptions.PathAdjustments.ReplicateEntirePath
+                Case StartingFolderOptions.MakeAsRoot
                     uiOption2RadioButton.Checked = True
-                Case DestinationOptions.PathAdjustments.MakeIdenticalFolder
+                Case StartingFolderOptions.UseFullPath
                     uiOption3RadioButton.Checked = True
             End Select
             Updating = False
@@ -102,7 +102,7 @@ Partial Public Class DestinationOptionsControl
         End If
     End Sub
 
-    Private Sub uiCreateRadioButton_CheckedChanged(sender As Object, e As System.EventArgs)
+    Private Sub uiCreateRadioButton_CheckedChanged(sender As Object, e As System.EventArgs) Handles uiCreateRadioButton.CheckedChanged, uiCreateAndWarnRadioButton.CheckedChanged, uiTerminateRadioButton.CheckedChanged
         If Not Updating And sender.checked Then
             Save()
         End If

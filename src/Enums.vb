@@ -3,7 +3,7 @@ Imports DocumentProcessor90
 ''' <summary>
 ''' Values start at 1, so an uninitialized field holding 0 matches no option.
 ''' </summary>
-Module Enums
+Public Module Enums
     Public Enum DestinationFolderOptions
 
         Create = 1

@@ -3,7 +3,7 @@
 Imports Laserfiche.Custom.Activities
 Imports Laserfiche.Custom.Activities.CustomActivityExtensions
 Imports Laserfiche.Base
-Imports LMA90 = Laserfiche.Base.LicenseModule
+Imports LMA90 = FolderExport.LicenseModule
 Imports Laserfiche.Custom.Activities.com.laserfiche.sdk
 Imports DocumentProcessor90
 Imports PdfExporter90
