@@ -96,7 +96,7 @@ Partial Public Class DestinationOptionsControl
     ''' <summary>
     ''' Handles LostFocus as well, so leaving the box saves even when no value change was raised.
     ''' </summary>
-    Private Sub uiFolderTextBox_ValueChanged(sender As Object, e As Laserfiche.ComponentModel.PropertyValueChangedEventArgs) Handles uiFolderTextBox.LostFocus, uiFolderTextBox.ValueChanged
+    Private Sub uiFolderTextBox_ValueChanged(sender As Object, e As System.EventArgs) Handles uiFolderTextBox.LostFocus, uiFolderTextBox.ValueChanged
         If Not Updating Then
             Save()
         End If
