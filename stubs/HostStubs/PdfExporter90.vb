@@ -17,24 +17,24 @@ Namespace PdfExporter90
     End Enum
 
     Public Class ExportOptions
-        Public Property Layers As Integer
-        Public Property RedactionOption As Integer
+        Private _layers As Integer
+        Private _redactionOption As Integer
 
         Public Sub SetLayers(layers As Integer)
-            Me.Layers = layers
+            _layers = layers
         End Sub
 
         Public Sub SetRedactionOption(redactionOption As Integer)
-            Me.RedactionOption = redactionOption
+            _redactionOption = redactionOption
         End Sub
     End Class
 
     Public Class PdfExporter
-        Public Sub New(options As ExportOptions)
-            Me.Options = options
-        End Sub
+        Private ReadOnly _options As ExportOptions
 
-        Public ReadOnly Property Options As ExportOptions
+        Public Sub New(options As ExportOptions)
+            _options = options
+        End Sub
 
         Public Function ExportPages(document As LFDocument) As Byte()
             Dim pageCount As Integer = document.PageCount
