@@ -111,15 +111,18 @@ Namespace DocumentProcessor90
         Private Shared Function RgbPixels(image As Bitmap) As Byte()
             Dim data As BitmapData = image.LockBits(New Rectangle(Point.Empty, image.Size), ImageLockMode.ReadOnly, PixelFormat.Format24bppRgb)
             Dim row(data.Stride - 1) As Byte
-            Dim pixels As New List(Of Byte)(image.Width * image.Height * 3)
+            Dim pixels(image.Width * image.Height * 3 - 1) As Byte
             For y As Integer = 0 To image.Height - 1
                 Runtime.InteropServices.Marshal.Copy(data.Scan0 + y * data.Stride, row, 0, data.Stride)
                 For x As Integer = 0 To image.Width - 1
-                    pixels.AddRange({row(x * 3 + 2), row(x * 3 + 1), row(x * 3)})
+                    Dim i As Integer = (y * image.Width + x) * 3
+                    pixels(i) = row(x * 3 + 2)
+                    pixels(i + 1) = row(x * 3 + 1)
+                    pixels(i + 2) = row(x * 3)
                 Next
             Next
             image.UnlockBits(data)
-            Return pixels.ToArray()
+            Return pixels
         End Function
 
     End Class

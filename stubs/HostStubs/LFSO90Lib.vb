@@ -104,7 +104,7 @@ Namespace LFSO90Lib
         Friend Shared ReadOnly ImageExtensions As String() = {".tif", ".tiff", ".png", ".jpg", ".jpeg", ".bmp", ".gif"}
 
         Friend ReadOnly DiskPath As String
-        Private _pageCount As Integer = -1
+        Private _image As Image
 
         Friend Sub New(diskPath As String, id As Integer)
             Me.DiskPath = diskPath
@@ -138,32 +138,27 @@ Namespace LFSO90Lib
         ''' <summary>The image's frames; an electronic document or a zero-byte image has none.</summary>
         Public ReadOnly Property PageCount As Integer
             Get
-                If _pageCount < 0 Then
-                    _pageCount = 0
-                    If ElectFile.IsEmpty AndAlso New FileInfo(DiskPath).Length > 0 Then
-                        Using image As Image = LoadImage()
-                            _pageCount = image.GetFrameCount(New FrameDimension(image.FrameDimensionsList(0)))
-                        End Using
-                    End If
-                End If
-                Return _pageCount
+                If Not ElectFile.IsEmpty OrElse New FileInfo(DiskPath).Length = 0 Then Return 0
+                Return LoadedImage().GetFrameCount(New FrameDimension(LoadedImage().FrameDimensionsList(0)))
             End Get
         End Property
 
         ''' <summary>Page 1 and up, as a bitmap of its own.</summary>
         Friend Function GetPage(pageNumber As Integer) As Bitmap
-            Using image As Image = LoadImage()
-                image.SelectActiveFrame(New FrameDimension(image.FrameDimensionsList(0)), pageNumber - 1)
-                Return New Bitmap(image)
-            End Using
+            Dim image As Image = LoadedImage()
+            image.SelectActiveFrame(New FrameDimension(image.FrameDimensionsList(0)), pageNumber - 1)
+            Return New Bitmap(image)
         End Function
 
-        Private Function LoadImage() As Image
-            Return Image.FromStream(New MemoryStream(File.ReadAllBytes(DiskPath)))
+        ''' <summary>The image file, read once and kept until Dispose.</summary>
+        Private Function LoadedImage() As Image
+            If _image Is Nothing Then _image = Image.FromStream(New MemoryStream(File.ReadAllBytes(DiskPath)))
+            Return _image
         End Function
 
         Public Sub Dispose() Implements IDisposable.Dispose
-            _pageCount = -1
+            If _image IsNot Nothing Then _image.Dispose()
+            _image = Nothing
         End Sub
 
     End Class
