@@ -109,6 +109,7 @@ Public Class ImageOptionsControl
             Me.Height = height
             Updating = False
         Catch ex As Exception
+            Updating = False
             LfMessageBox.Show(ex.Message, "Error", LfMessageBoxConfiguration.Ok)
         End Try
     End Sub

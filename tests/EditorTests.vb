@@ -71,6 +71,20 @@ Public Class EditorTests
         editor.uiFormatComboBox.SelectedItem = "PDF (color/grayscale)"
         Assert.Equal("PDF (color/grayscale)", ObjectSerializer.Deserialize(Of ImageOptions)(CStr(editor.Value)).Format)
         Assert.Equal(128, editor.Height)
+
+        ' A stored scale outside the track bar's range is reported, and later changes still save.
+        Dim timer As New Timer With {.Interval = 100}
+        AddHandler timer.Tick, Sub()
+                                   Dim box As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(form) form.Text = "Error")
+                                   If box Is Nothing Then Return
+                                   timer.Stop()
+                                   box.Close()
+                               End Sub
+        timer.Start()
+        Dim reopened As New ImageOptionsControl()
+        reopened.Value = ObjectSerializer.Serialize(New ImageOptions With {.ImageScale = 20000})
+        reopened.uiIncludeAnnotationsCheckBox.Checked = True
+        Assert.True(ObjectSerializer.Deserialize(Of ImageOptions)(CStr(reopened.Value)).IncludeAnnotations)
     End Sub
 
     <Fact>
