@@ -132,11 +132,13 @@ Public Class ModuleTests
         File.WriteAllText(InRepository("Docs/Report.pdf"), "report bytes")
         File.WriteAllText(InRepository("Docs/Data.json"), "{}")
         File.WriteAllText(InRepository("Docs/Blank.tif"), "")
+        File.WriteAllText(InRepository("Docs/Log"), "log")
 
         Dim results As ActivityResults = Export("\Docs")
 
         Assert.Equal("report bytes", File.ReadAllText(Output("Docs", "Report.pdf")))
         Assert.Equal("{}", File.ReadAllText(Output("Docs", "Data.json")))
+        Assert.Equal("log", File.ReadAllText(Output("Docs", "Log.")))
         Assert.Equal(0, New FileInfo(Output("Docs", "Blank.png")).Length)
         Dim message As String = Assert.Single(results.ErrorList)
         Assert.Matches("^Document ID \d+ has no pages\.  A zero byte file was exported to '.*Blank\.png' instead\.$", message)

@@ -159,10 +159,10 @@ Partial Public Class FolderExportActivity
                             Next
 
                             'Remove the existing file extension, if any
-                            If exportFileName.LastIndexOf(".") = (exportFileName.Length - 4) Then
+                            If exportFileName.Contains(".") AndAlso exportFileName.LastIndexOf(".") = (exportFileName.Length - 4) Then
                                 ' Only a dot exactly four characters from the end counts as an
-                                ' extension. "Report.pdf" becomes "Report", while "Photo.jpeg" is
-                                ' left as is.
+                                ' extension. "Report.pdf" becomes "Report", while "Photo.jpeg" and
+                                ' "Log" are left as they are.
                                 exportFileName = exportFileName.Substring(0, exportFileName.LastIndexOf("."))
                             End If
 
@@ -215,8 +215,9 @@ Partial Public Class FolderExportActivity
                         Catch ex As Exception
                             'Track skipped documents as an error
                             activityResults.ErrorList.Add("Error exporting document ID " & lfDocument.ID.ToString() & ". " & ex.Message)
-                            ' A failed document is recorded with its ID and the loop moves to the
-                            ' next entry, so one bad document does not stop the folder.
+                            ' A failed document is recorded with its ID, released, and the loop moves
+                            ' to the next entry, so one bad document does not stop the folder.
+                            If (Not lfDocument Is Nothing) Then lfDocument.Dispose()
                             Continue For
                         End Try
 
@@ -229,8 +230,8 @@ Partial Public Class FolderExportActivity
         End Sub
 
         ''' <summary>
-        ''' Returns False instead of throwing. OnExecute turns any False, including one caused by an
-        ''' access error, into the "does not exist" message. With ClearPath set, an existing
+        ''' Returns False instead of throwing. An access error's own message goes to ErrorList first;
+        ''' OnExecute turns any False into the "does not exist" message. With ClearPath set, an existing
         ''' destination folder is deleted with its contents and True is returned; ProcessFolder
         ''' recreates it.
         ''' </summary>
@@ -263,6 +264,7 @@ Partial Public Class FolderExportActivity
                 End If
 
             Catch ex As Exception
+                results.ErrorList.Add(ex.Message)
                 pathsValid = False
             End Try
 
