@@ -8,6 +8,18 @@ Imports Xunit
 
 Public Class EditorTests
 
+    ''' <summary>Hands the first open form of type T that matches to handle, once, while a modal call runs.</summary>
+    Private Shared Sub WhenFormOpens(Of T As Form)(match As Func(Of T, Boolean), handle As Action(Of T))
+        Dim timer As New Timer With {.Interval = 100}
+        AddHandler timer.Tick, Sub()
+                                   Dim form As T = Application.OpenForms.OfType(Of T)().FirstOrDefault(match)
+                                   If form Is Nothing Then Return
+                                   timer.Stop()
+                                   handle(form)
+                               End Sub
+        timer.Start()
+    End Sub
+
     <Fact>
     Public Sub DestinationOptionsEditor_SavesEachChoiceAndShowsAStoredValue()
         Dim editor As New DestinationOptionsControl()
@@ -73,14 +85,7 @@ Public Class EditorTests
         Assert.Equal(128, editor.Height)
 
         ' A stored scale outside the track bar's range is reported, and later changes still save.
-        Dim timer As New Timer With {.Interval = 100}
-        AddHandler timer.Tick, Sub()
-                                   Dim box As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(form) form.Text = "Error")
-                                   If box Is Nothing Then Return
-                                   timer.Stop()
-                                   box.Close()
-                               End Sub
-        timer.Start()
+        WhenFormOpens(Of Form)(Function(box) box.Text = "Error", Sub(box) box.Close())
         Dim reopened As New ImageOptionsControl()
         reopened.Value = ObjectSerializer.Serialize(New ImageOptions With {.ImageScale = 20000})
         reopened.uiIncludeAnnotationsCheckBox.Checked = True
@@ -90,15 +95,11 @@ Public Class EditorTests
     <Fact>
     Public Sub LicenseEditor_OpensTheLicenceDialogWithTheReportedStatus()
         Dim shownStatus As String = Nothing
-        Dim timer As New Timer With {.Interval = 100}
-        AddHandler timer.Tick, Sub()
-                                   Dim dialog As LicenseDialog = Application.OpenForms.OfType(Of LicenseDialog)().FirstOrDefault()
-                                   If dialog Is Nothing Then Return
-                                   timer.Stop()
-                                   shownStatus = dialog.uiStatusLabel.Text
-                                   dialog.uiCloseButton.PerformClick()
-                               End Sub
-        timer.Start()
+        WhenFormOpens(Of LicenseDialog)(Function(dialog) True,
+                                        Sub(dialog)
+                                            shownStatus = dialog.uiStatusLabel.Text
+                                            dialog.uiCloseButton.PerformClick()
+                                        End Sub)
         Call New LicenseControl().EditProperty()
 
         Assert.StartsWith("License status: ", shownStatus)
