@@ -55,9 +55,9 @@ Public Class ModuleTests
         Dim folder As LFSO90Lib.LFFolder = New LFSO90Lib.LFDatabase(Path.Combine(_root, "repo")).GetEntryByPath(startPath)
         Assert.True(ValidatePath(options.DestinationOptions, results))
         Select Case options.DestinationOptions.AdjustPath
-            Case 1 : options.SpliceLocation = folder.FullPath.LastIndexOf("\")
-            Case 2 : options.SpliceLocation = folder.FullPath.Length
-            Case 3 : options.SpliceLocation = 0
+            Case StartingFolderOptions.MakeAsSubFolder : options.SpliceLocation = folder.FullPath.LastIndexOf("\")
+            Case StartingFolderOptions.MakeAsRoot : options.SpliceLocation = folder.FullPath.Length
+            Case StartingFolderOptions.UseFullPath : options.SpliceLocation = 0
         End Select
         CallModule("ProcessFolder", folder, options, results)
         Return results

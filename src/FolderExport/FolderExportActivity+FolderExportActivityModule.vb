@@ -78,15 +78,15 @@ Partial Public Class FolderExportActivity
                     'Based on AdjustPath setting, adjust path splice location
                     Select Case activityOptions.DestinationOptions.AdjustPath
                         ' Example with destination "C:\Out" and a start folder whose FullPath is
-                        ' "\Clients\Acme". Case 1 keeps "\Acme", giving "C:\Out\Acme\". Case 2
-                        ' keeps an empty string, giving "C:\Out\". Case 3 keeps the whole path,
-                        ' giving "C:\Out\Clients\Acme\". Any other value leaves SpliceLocation as
-                        ' ActivityOptions sets it.
-                        Case 1 '"Include starting folder"
+                        ' "\Clients\Acme". MakeAsSubFolder keeps "\Acme", giving "C:\Out\Acme\".
+                        ' MakeAsRoot keeps an empty string, giving "C:\Out\". UseFullPath keeps the
+                        ' whole path, giving "C:\Out\Clients\Acme\". Any other value leaves
+                        ' SpliceLocation as ActivityOptions sets it.
+                        Case StartingFolderOptions.MakeAsSubFolder '"Include starting folder"
                             activityOptions.SpliceLocation = lfFolder.FullPath.LastIndexOf("\")
-                        Case 2 '"Adjust to current folder level"
+                        Case StartingFolderOptions.MakeAsRoot '"Adjust to current folder level"
                             activityOptions.SpliceLocation = lfFolder.FullPath.Length
-                        Case 3 '"Do not adjust path"
+                        Case StartingFolderOptions.UseFullPath '"Do not adjust path"
                             activityOptions.SpliceLocation = 0
                     End Select
 
@@ -240,25 +240,22 @@ Partial Public Class FolderExportActivity
             Dim pathsValid As Boolean = False
 
             Try
-                ' validPath is always True, so each comparison below reduces to the condition on
-                ' its right.
-                Dim validPath As Boolean = True
-                If validPath = IO.Directory.Exists(destinationOptions.Folder) Then
+                If IO.Directory.Exists(destinationOptions.Folder) Then
                     If destinationOptions.ClearPath Then
                         DeleteDirectory(destinationOptions.Folder)
                     End If
                     pathsValid = True
                 Else
-                    ' CreatePath 1 creates silently, 2 creates and adds a warning, and 3 refuses.
-                    ' Any other value also leaves pathsValid False.
-                    If validPath = (destinationOptions.CreatePath = 1) Then 'Automatically
+                    ' Create creates silently, CreateAndWarn creates and adds a warning, and
+                    ' Terminate refuses. Any other value also leaves pathsValid False.
+                    If destinationOptions.CreatePath = DestinationFolderOptions.Create Then 'Automatically
                         IO.Directory.CreateDirectory(destinationOptions.Folder)
                         pathsValid = True
-                    ElseIf validPath = (destinationOptions.CreatePath = 2) Then 'Ask once
+                    ElseIf destinationOptions.CreatePath = DestinationFolderOptions.CreateAndWarn Then 'Ask once
                         IO.Directory.CreateDirectory(destinationOptions.Folder)
                         results.WarningList.Add("Export destination folder '" & destinationOptions.Folder & "' was created.")
                         pathsValid = True
-                    ElseIf validPath = (destinationOptions.CreatePath = 3) Then 'Do not create
+                    ElseIf destinationOptions.CreatePath = DestinationFolderOptions.Terminate Then 'Do not create
                         pathsValid = False
                     End If
                 End If
