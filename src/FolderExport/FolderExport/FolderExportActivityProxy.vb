@@ -496,9 +496,7 @@ Namespace FolderExport.FolderExport
         Protected Overrides Sub WriteProperties(writer As System.Xml.XmlWriter)
             MyBase.WriteProperties(writer)
 
-            ' This literal must stay equal to DestinationOptionsPropertyName, or ReadProperties
-            ' will not find the saved value.
-            Laserfiche.Workflow.ComponentModel.PropertySerializer.Serialize(Of Object)(DestinationOptions, writer, "DestinationOptions")
+            Laserfiche.Workflow.ComponentModel.PropertySerializer.Serialize(Of Object)(DestinationOptions, writer, DestinationOptionsPropertyName)
             Laserfiche.Workflow.ComponentModel.PropertySerializer.Serialize(Of Object)(FileNamingConflict, writer, FileNamingConflictPropertyName)
             Laserfiche.Workflow.ComponentModel.PropertySerializer.Serialize(Of Object)(ImageOptions, writer, ImageOptionsPropertyName)
 
@@ -616,7 +614,7 @@ Namespace FolderExport.FolderExport
 
 #End Region
 
-#Region "CustomWorkflowActivity_ActivityPropertyChanged"
+#Region "Workflow_ActivityPropertyChanged"
 
         ''' <summary>
         ''' This is the target of the subscription in Initialize and Uninitialize. It takes no
