@@ -60,7 +60,7 @@ Public Class ImageOptionsControl
     Protected Sub UpdatePropertyPane()
         Try
             Dim options As ImageOptions = ObjectSerializer.Deserialize(Of ImageOptions)(CStr(Value))
-            Dim enablePdfEncryption As Boolean = False
+            Dim enableRotationAndScale As Boolean = False
             Dim enableAnnotationsAndRedactions As Boolean = False
             Dim enableOther As Boolean = False
 
@@ -80,12 +80,12 @@ Public Class ImageOptionsControl
             End If
             'set control states based on selected format
             If uiFormatComboBox.Text = "PDF (color/grayscale)" Then
-                enablePdfEncryption = False
+                enableRotationAndScale = False
                 ' A height of 128 cuts the panel off above the rotation and scale rows, which
                 ' start at 140. PDF then shows only the format and annotation options.
                 height = 128
             Else
-                enablePdfEncryption = True
+                enableRotationAndScale = True
                 height = 240
             End If
 
@@ -102,9 +102,9 @@ Public Class ImageOptionsControl
             Me.uiIncludeAnnotationsCheckBox.Enabled = enableAnnotationsAndRedactions
             Me.uiIncludeStickyNotesCheckBox.Enabled = enableAnnotationsAndRedactions
             Me.BlackoutRedactionsCheckBox.Enabled = enableOther
-            Me.uiRotationComboBox.Enabled = enablePdfEncryption
-            Me.uiScaleTrackBar.Enabled = enablePdfEncryption
-            Me.uiScaleLabel.Enabled = enablePdfEncryption
+            Me.uiRotationComboBox.Enabled = enableRotationAndScale
+            Me.uiScaleTrackBar.Enabled = enableRotationAndScale
+            Me.uiScaleLabel.Enabled = enableRotationAndScale
 
             Me.Height = height
             Updating = False
@@ -145,7 +145,7 @@ Public Class ImageOptionsControl
         End If
     End Sub
 
-    Private Sub BlackoutRedactionsCheckBox_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles uiBlackoutRedactionsCheckBox.CheckedChanged
+    Private Sub uiBlackoutRedactionsCheckBox_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles uiBlackoutRedactionsCheckBox.CheckedChanged
         If Updating = False Then
             Save()
         End If

@@ -34,10 +34,10 @@ Public Class LicenseControl
     Private Sub lblSetup_MouseEnter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lblSetup.MouseEnter
         ' Highlights the label while the pointer is over it. MouseLeave switches it to a lighter
         ' shade.
-        Me.lblSetup.BackColor = Color.FromArgb(CType(CType(184, Byte), Integer), CType(CType(209, Byte), Integer), CType(CType(248, Byte), Integer))
+        Me.lblSetup.BackColor = Color.FromArgb(184, 209, 248)
     End Sub
 
     Private Sub lblSetup_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lblSetup.MouseLeave
-        Me.lblSetup.BackColor = Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(235, Byte), Integer), CType(CType(253, Byte), Integer))
+        Me.lblSetup.BackColor = Color.FromArgb(219, 235, 253)
     End Sub
 End Class
