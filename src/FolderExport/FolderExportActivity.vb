@@ -169,7 +169,7 @@ Partial Public Class FolderExportActivity
         options.SetProperty(DestinationOptionsPropertyName, DestinationOptions)
         options.SetProperty(ImageOptionsPropertyName, ImageOptions)
         options.SetProperty(FilenameConflictPropertyName, FileNamingConflict)
-        'Do not set liscense dialog as a property. This property is not crucial for activity execution.
+        'Do not set license dialog as a property. This property is not crucial for activity execution.
     End Sub
 
     ''' <summary>
